@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents scrGyou As System.Windows.Forms.VScrollBar
+    Friend WithEvents txtTitle As System.Windows.Forms.TextBox
+    Friend WithEvents txtArtist As System.Windows.Forms.TextBox
+    Friend WithEvents cmbZok0 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbZok1 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbZok2 As System.Windows.Forms.ComboBox
+    Friend WithEvents scrPlay As System.Windows.Forms.HScrollBar
+    Friend WithEvents butConfig As System.Windows.Forms.Button
+    Friend WithEvents butOpen As System.Windows.Forms.Button
+    Friend WithEvents butHide As System.Windows.Forms.Button
+    Friend WithEvents lblJunni As System.Windows.Forms.Label
+    Friend WithEvents lblDate As System.Windows.Forms.Label
+    Friend WithEvents txtLyric As System.Windows.Forms.TextBox
+    Friend WithEvents txtCompo As System.Windows.Forms.TextBox
+    Friend WithEvents cmbPath As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbPlaymode As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbCutmode As System.Windows.Forms.ComboBox
+    Friend WithEvents lblLyric As System.Windows.Forms.Label
+    Friend WithEvents lblCompo As System.Windows.Forms.Label
+    Friend WithEvents butMae As System.Windows.Forms.Button
+    Friend WithEvents butTugi As System.Windows.Forms.Button
+    Friend WithEvents butKousin As System.Windows.Forms.Button
+    Friend WithEvents butReset As System.Windows.Forms.Button
+    Friend WithEvents nudStart As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudEnd As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudLength As System.Windows.Forms.NumericUpDown
+    Friend WithEvents butTest As System.Windows.Forms.Button
+    Friend WithEvents butToStart As System.Windows.Forms.Button
+    Friend WithEvents butToEnd As System.Windows.Forms.Button
+    Friend WithEvents butPlay As System.Windows.Forms.Button
+    Friend WithEvents lblUrange As System.Windows.Forms.Label
+    Friend WithEvents butRec As System.Windows.Forms.Button
+    Friend WithEvents grbPicup As System.Windows.Forms.GroupBox
+    Friend WithEvents nudNow As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblLength As System.Windows.Forms.Label
+    Friend WithEvents butSendEnd As System.Windows.Forms.Button
+    Friend WithEvents butSendStart As System.Windows.Forms.Button
+    Friend WithEvents lblNow As System.Windows.Forms.Label
+    Friend WithEvents cmbPicupZok As System.Windows.Forms.ComboBox
+    Friend WithEvents lblDrdr As System.Windows.Forms.Label
+    Friend WithEvents cmbPicupArtist As System.Windows.Forms.ComboBox
+    Friend WithEvents OpeDia As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents Timer As System.Windows.Forms.Timer
+    Friend WithEvents butExi As System.Windows.Forms.Button
+    Friend WithEvents FonDia As System.Windows.Forms.FontDialog
+    Friend WithEvents lisPicUp As System.Windows.Forms.ListBox
+    Friend WithEvents nudRange As System.Windows.Forms.NumericUpDown
+    Friend WithEvents prog As System.Windows.Forms.ProgressBar
+    Friend WithEvents trkVol As System.Windows.Forms.TrackBar
+    Friend WithEvents lblOnryou As System.Windows.Forms.Label
+End Class
