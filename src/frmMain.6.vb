@@ -2,7 +2,6 @@ Option Explicit On
 Imports Microsoft.Office.Interop
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
-    Private Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (ByVal lpstrCommand As String, ByVal lpstrReturnString As String, ByVal uReturnLength As Integer, ByVal hwndCallback As Integer) As Integer
 
 #Region "海外シーン"
     Private Sub txtLyric_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLyric.TextChanged
@@ -104,7 +103,7 @@ Partial Friend Class frmMain
         Dim proExec As Process
         ' Process.Start does not wait, so CalRefresh runs while cal.txt may still be open for
         ' editing.
-        proExec = Process.Start(AppPath & "\cal.txt")
+        proExec = Process.Start("xdg-open", """" & IO.Path.Combine(AppPath, "cal.txt") & """")
         CalRefresh()
     End Sub
 

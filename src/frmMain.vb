@@ -27,16 +27,6 @@ Partial Friend Class frmMain
 #Region "宣言"
 
     ''' <summary>
-    ''' The ANSI entry point, so command strings are marshalled as ANSI text. A return of zero means
-    ''' success; any other value is an MCI error code.
-    ''' </summary>
-    Private Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" ( _
-        ByVal lpstrCommand As String, _
-        ByVal lpstrReturnString As String, _
-        ByVal uReturnLength As Integer, _
-        ByVal hwndCallback As Integer) As Integer
-
-    ''' <summary>
     ''' This blocks the calling thread. Called on the UI thread, it freezes the form and holds back
     ''' Timer ticks for the whole wait.
     ''' </summary>
