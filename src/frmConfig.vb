@@ -40,6 +40,17 @@ Public Class frmConfig
     End Sub
 
     ''' <summary>
+    ''' 画面項目の変更(新規登録時のカット位置)
+    ''' </summary>
+    Private Sub nudDefoStart_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudDefoStart.ValueChanged
+        DefoStart = CInt(nudDefoStart.Value)
+    End Sub
+
+    Private Sub nudDefoLength_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudDefoLength.ValueChanged
+        DefoLength = CInt(nudDefoLength.Value)
+    End Sub
+
+    ''' <summary>
     ''' 画面項目の変更(録音パス関連)
     ''' </summary>
     ''' <param name="sender"></param>

@@ -366,7 +366,7 @@ L1:     Escape()
         xlBook = xlApp.Workbooks.Open(Path)
         xlSheet = xlBook.Worksheets(1)
         xlApp.Visible = True
-        XlPath = Strings.Left(Path, InStrRev(Path, "\") - 1)
+        XlPath = Strings.Left(Path, InStrRev(Replace(Path, "/", "\"), "\") - 1)
 
         butHide.Text = "表を隠す"
         Shut(True)

@@ -173,6 +173,7 @@ Partial Class frmMain
             cmbPlaymode.SelectedIndex = 0
             cmbCutmode.SelectedIndex = 0
             Shut(False)
+            Busy = False
         End If
 
         cmbSpeed.SelectedIndex = 10
