@@ -123,10 +123,12 @@ Public Class PlayTests
         Dim Main As frmMain = Start(Home, Table(Home, Track(Home, 1, Tenths:=60, Length:=45)))
 
         Main.cmbSpeed.SelectedIndex = 0 ' 1.50
+        Dim Clock As Stopwatch = Stopwatch.StartNew()
         Main.butPlay.PerformClick()
         Wait(Function() False, 2)
         Main.butPlay.PerformClick()
-        Assert.InRange(Main.nudNow.Value - 10, 26D, 36D)
+        Dim Played As Decimal = CDec(Clock.ElapsedMilliseconds / 100) * 1.5D
+        Assert.InRange(Main.nudNow.Value - 10, Played - 5, Played)
     End Sub
 
     <Fact>
