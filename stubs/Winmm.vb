@@ -81,9 +81,7 @@ Public Module Winmm
                 If Words.Length < 4 Then Return MCIERR_UNRECOGNIZED_COMMAND
                 D.Hold()
                 D.Position = Math.Min(CInt(Words(3)), D.Length)
-            Case "play"
-                If D.Clock Is Nothing Then D.Clock = Stopwatch.StartNew()
-            Case "record"
+            Case "play", "record"
                 If D.Clock Is Nothing Then D.Clock = Stopwatch.StartNew()
             Case "pause", "stop"
                 D.Hold()
