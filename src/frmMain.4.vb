@@ -128,11 +128,12 @@ Partial Class frmMain
                     Case Is = "2"
                         .rad_2.Checked = True
                     Case Else
-                        If Dir(w) = "" Then
+                        If Dir(w, FileAttribute.Directory) = "" Then
                             .rad_1.Checked = True
                         Else
                             .rad_3.Checked = True
                             .txtRecPath.Text = w
+                            RecPath = w
                         End If
                 End Select
             End With

@@ -37,7 +37,7 @@ Partial Friend Class frmMain
         If CutMode = 2 Then Exit Sub
         MStart = nudStart.Value
         MLength = nudLength.Value
-        MEnd = End_
+        MEnd = nudEnd.Value
     End Sub
 
     Private Sub nudLength_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudLength.ValueChanged
@@ -63,7 +63,7 @@ Partial Friend Class frmMain
         If CutMode = 2 Then Exit Sub
         MStart = nudStart.Value
         MLength = nudLength.Value
-        MEnd = End_
+        MEnd = nudEnd.Value
     End Sub
 
     Private Sub nudEnd_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudEnd.ValueChanged

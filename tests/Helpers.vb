@@ -53,9 +53,10 @@ Module Helpers
     ''' reads the log back and opens the table at the given row.
     ''' </summary>
     Function Start(ByVal Home As String, Optional ByVal TablePath As String = "@", Optional ByVal PlayMode As Integer = 1,
-                   Optional ByVal Range As Integer = 4, Optional ByVal CutMode As Integer = 0, Optional ByVal Row As Integer = 2) As frmMain
+                   Optional ByVal Range As Integer = 4, Optional ByVal CutMode As Integer = 0, Optional ByVal Row As Integer = 2,
+                   Optional ByVal RecordTo As String = "2") As frmMain
         File.WriteAllText(Path.Combine(Home, "log.txt"), String.Join(vbCrLf, {PlayMode, Range, TablePath, CutMode, "Arial", 12,
-            False, False, False, True, False, 80, 800, 450, 5, 2, Row, "/", "."}) & vbCrLf)
+            False, False, False, True, False, 80, 800, 450, 5, RecordTo, Row, "/", "."}) & vbCrLf)
         Return Show()
     End Function
 

@@ -56,6 +56,11 @@ Public Class PlayTests
         Assert.Equal(50D, Main.nudNow.Value)
         Scroll(Main.scrPlay, 40)
         Assert.Equal(40D, Main.nudNow.Value)
+        ' Play stops at MEnd: it follows the end box when the length, or a start past the end, moves it.
+        Main.nudLength.Value = 10
+        Assert.Equal({30D, 10D, 40D, 40D}, {Main.nudStart.Value, Main.nudLength.Value, Main.nudEnd.Value, CDec(Field(Main, "MEnd"))})
+        Main.nudStart.Value = 45
+        Assert.Equal({45D, 10D, 55D, 55D}, {Main.nudStart.Value, Main.nudLength.Value, Main.nudEnd.Value, CDec(Field(Main, "MEnd"))})
     End Sub
 
     <Fact>

@@ -91,8 +91,13 @@ Public Class TableTests
         Dim Home As String = NewHome()
         Dim Sub1 As String = Path.Combine(Home, "sub")
         Directory.CreateDirectory(Sub1)
-        Dim Main As frmMain = Start(Home, Table(Sub1, Track(Sub1, 1)))
+        ' A record folder saved in log.txt comes back as 指定 while it exists, else as the table's folder.
+        Start(Home, Table(Sub1, Track(Sub1, 1)), RecordTo:=Path.Combine(Home, "gone"))
+        Assert.True(Global.Midareuchi.My.MyProject.Forms.frmConfig.rad_1.Checked)
+        Dim Main As frmMain = Start(Home, Table(Sub1, Track(Sub1, 1)), RecordTo:=Directory.CreateDirectory(Path.Combine(Home, "rec")).FullName)
         Dim Config As frmConfig = Global.Midareuchi.My.MyProject.Forms.frmConfig
+        Assert.True(Config.rad_3.Checked)
+        Assert.Equal(Path.Combine(Home, "rec"), RecPath)
 
         Config.nudDefoStart.Value = 123
         Config.nudDefoLength.Value = 45
