@@ -85,8 +85,8 @@ Public Class frmConfig
         butRecPath.Enabled = False
         ' This handler runs for both the radio that was cleared and the one that was set, so it
         ' can run twice per switch. IIf evaluates both XlPath and AppPath every time.
-        RecPath = CStr(IIf(rad_1.Checked, XlPath, AppPath))
-        ' When switching to the specified-folder option, the box keeps showing the current path.
+        ' When switching to the specified-folder option, RecPath and the box keep the current path.
+        If rad_3.Checked = False Then RecPath = CStr(IIf(rad_1.Checked, XlPath, AppPath))
         If rad_3.Checked = False Then txtRecPath.Text = RecPath
     End Sub
 

@@ -116,11 +116,11 @@ Partial Friend Class frmMain
                 FileGet(j, ADTag(i))
             Next
             FileClose(j)
-            ' Fields are decoded with the system ANSI code page and only trailing spaces are
-            ' trimmed. Column 13 holds the path MChange reads back, and sheet row N + 1 holds rank
-            ' N.
-            CSVLine = CSVLine & "," & N & "," & RTrim(Encoding.Default.GetString(ADTag, 0, 30)) & "," _
-                                  & RTrim(Encoding.Default.GetString(ADTag, 30, 30)) & ",,,,,," _
+            ' Fields are decoded with the system ANSI code page, their padding trimmed, and written
+            ' in quotes so a comma stays in its column. Column 13 holds the path MChange reads
+            ' back, and sheet row N + 1 holds rank N.
+            CSVLine = CSVLine & "," & N & ",""" & Replace(Encoding.Default.GetString(ADTag, 0, 30).TrimEnd(Chr(0), " "c), """", """""") & """,""" _
+                                  & Replace(Encoding.Default.GetString(ADTag, 30, 30).TrimEnd(Chr(0), " "c), """", """""") & """,,,,,," _
                                   & Now.ToString("yy/M/d") & "," & DefoStart & "," & DefoLength & "," & FPath & vbCrLf
         Next
         If Not MPath Is Nothing Then
@@ -146,7 +146,7 @@ Partial Friend Class frmMain
         i = MsgBox(CSVPath & vbCrLf & "を作成しました。今すぐ開きますか？", MsgBoxStyle.YesNo, "ランキング表作成完了")
         If i = MsgBoxResult.Yes Then OpenXl(CSVPath)
         Exit Sub
-L0:     Escape()
+L0:     FileClose() : Escape()
     End Sub
 
     Private Sub MChange(ByVal ToGyou As Short) 'トラックが変わったときにやることを纏めた。
@@ -201,14 +201,14 @@ L0:     Escape()
                             Else
                                 ToGyou -= 1
                             End If
-                        Next : Err = 0
+                        Next : If Err <= Range Then Err = 0
                     Case 3 '1曲リピート
                         Exit Sub
                 End Select
             End If
             Gyou = ToGyou
         Else '再生履歴、ボタンは押せない
-            NOTB = False : Err = 1 : Gyou = ToGyou - 1000
+            NOTB = False : Err = 1 : Gyou = ToGyou - 1000 : NewPath = xlSheet.Cells(Gyou, 13).Value
         End If
         butPlay.Enabled = NOTB : butToStart.Enabled = NOTB : butToEnd.Enabled = NOTB
         frmConfig.butLetsRec.Enabled = NOTB
@@ -405,18 +405,18 @@ L1:     Escape()
                 Out = WavPath & Strings.Right(i, 3) & "].wav"
                 If Dir(Out) = "" Then Exit For
             Next
-            mciSendString("save wav " & Out, "", 0, 0)
+            mciSendString("save wav """ & Out & """", "", 0, 0)
         Else
             Select Case PlayMode '0逆順 1順次 2ランダム 3リピート 4歌練習
-                Case 0, 1 : mciSendString("save wav " & WavPath & RecStJunni & "_" & Gyou - 1 & "].wav", "", 0, 0)
+                Case 0, 1 : mciSendString("save wav """ & WavPath & RecStJunni & "_" & Gyou - 1 & "].wav""", "", 0, 0)
                 Case 2 : For i = 1001 To 1999
                         Out = WavPath & Strings.Right(i, 3) & "].wav"
                         If Dir(Out) = "" Then Exit For
-                    Next : mciSendString("save wav " & Out, "", 0, 0)
+                    Next : mciSendString("save wav """ & Out & """", "", 0, 0)
                 Case 3 : For i = 1001 To 1999
-                        Out = WavPath & txtTitle.Text & "].wav"
+                        Out = WavPath & txtTitle.Text & "_" & Strings.Right(i, 3) & "].wav"
                         If Dir(Out) = "" Then Exit For
-                    Next : mciSendString("save wav " & Out, "", 0, 0)
+                    Next : mciSendString("save wav """ & Out & """", "", 0, 0)
             End Select
         End If
         mciSendString("close wav", "", 0, 0)

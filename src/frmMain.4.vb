@@ -30,9 +30,8 @@ Partial Class frmMain
 
         'コマンドラインのデータを取得、表示
         w = Command()
-        ' Arguments are split on single spaces, so a path containing a space arrives as
-        ' several entries.
-        Dim st() As String = w.Split(" ")
+        ' The arguments as the shell gave them, so a quoted path with a space stays one entry.
+        Dim st(My.Application.CommandLineArgs.Count - 1) As String : My.Application.CommandLineArgs.CopyTo(st, 0)
 
         If w <> "" Then
             ffnum = st.Length
@@ -239,15 +238,15 @@ Partial Class frmMain
                         xlSheet.Cells(fy, 10).Value = Now.ToString("yy/M/d")
 
 
-                        ' Bytes 30-59 are the artist and bytes 0-29 the title. RTrim drops
-                        ' trailing spaces, but not trailing zero bytes.
-                        w = RTrim(System.Text.Encoding.Default.GetString(c, 30, 30))
+                        ' Bytes 30-59 are the artist and bytes 0-29 the title, padded with
+                        ' spaces or zero bytes.
+                        w = System.Text.Encoding.Default.GetString(c, 30, 30).TrimEnd(Chr(0), " "c)
 
                         If Not cmbPicupArtist.Items.Contains(w) Then cmbPicupArtist.Items.Add(w)
 
                         xlSheet.Cells(fy, 4).Value = w
                         xlSheet.Cells(fy, 3).Value = _
-                         RTrim(System.Text.Encoding.Default.GetString(c, 0, 30))
+                         System.Text.Encoding.Default.GetString(c, 0, 30).TrimEnd(Chr(0), " "c)
 
                         ' Data rows start at 2, so row 2 is numbered 1.
                         xlSheet.Cells(fy, 2).Value = fy - 1
@@ -279,8 +278,7 @@ Partial Class frmMain
 
         If Recording = 0 Then
 
-            ' MCI command strings are split on spaces, so a path with a space cannot be passed
-            ' as one argument.
+            ' MCI command strings are split on spaces; a folder with a space is refused.
             If InStrRev(RecPath, " ") > 0 Then
                 MsgBox("半角スペースを含むパスには出力できません。" & vbCrLf & _
                  "［設定］で他の出力先を指定してください。")
@@ -518,9 +516,8 @@ Partial Class frmMain
 
                     For a = 0 To Range - 2
 
-                        ' The upper bound is exclusive and shrinks by one each try, so later
-                        ' tries draw from a smaller range of rows.
-                        j = rnd.Next(2, Range - a)
+                        ' The upper bound is exclusive, so each try draws from rows 2 to Range.
+                        j = rnd.Next(2, Range + 1)
 
                         '再生中の曲と同一の曲が選ばれないように
                         If j <> Gyou Then

@@ -310,10 +310,10 @@ Error_:
                     xlSheet.Cells(L6, 11).Value = DefoStart
                     xlSheet.Cells(L6, 10).Value = Now.ToString("yy/M/d")
                     ' Bytes 30-59 hold the artist and 0-29 the title, padded with spaces or nulls.
-                    L2 = RTrim(System.Text.Encoding.Default.GetString(一時Path, 30, 30))
+                    L2 = System.Text.Encoding.Default.GetString(一時Path, 30, 30).TrimEnd(Chr(0), " "c)
                     xlSheet.Cells(L6, 4).Value = L2
                     If cmbPicupArtist.Items.Contains(L2) = False Then cmbPicupArtist.Items.Add(L2)
-                    xlSheet.Cells(L6, 3).Value = RTrim(System.Text.Encoding.Default.GetString(一時Path, 0, 30))
+                    xlSheet.Cells(L6, 3).Value = System.Text.Encoding.Default.GetString(一時Path, 0, 30).TrimEnd(Chr(0), " "c)
                     ' Column 2 gets the track number, one less than the row, since data starts at
                     ' row 2.
                     xlSheet.Cells(L6, 2).Value = L6 - 1

@@ -101,9 +101,9 @@ Partial Friend Class frmMain
 
     Private Sub butCal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butCal.Click
         Dim proExec As Process
-        ' Process.Start does not wait, so CalRefresh runs while cal.txt may still be open for
-        ' editing.
+        ' CalRefresh runs once the opener has returned, so it reads the saved edits.
         proExec = Process.Start("xdg-open", """" & IO.Path.Combine(AppPath, "cal.txt") & """")
+        proExec.WaitForExit()
         CalRefresh()
     End Sub
 

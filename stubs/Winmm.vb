@@ -2,6 +2,7 @@
 ' each alias's state; an MP3's length comes from the file (TagLibSharp) and its position runs as a
 ' clock; a recording is saved as a WAV file of silent samples for the time recorded.
 Public Module Winmm
+    Private Const MCIERR_UNRECOGNIZED_KEYWORD As Integer = 259
     Private Const MCIERR_UNRECOGNIZED_COMMAND As Integer = 261
     Private Const MCIERR_INVALID_DEVICE_NAME As Integer = 263
     Private Const MCIERR_FILE_NOT_FOUND As Integer = 275
@@ -102,9 +103,12 @@ Public Module Winmm
                 End While
                 If Running Then D.Clock = Stopwatch.StartNew()
             Case "save"
+                ' save wav <file>: a file with a space must be in quotes.
                 If Words.Length < 3 Then Return MCIERR_UNRECOGNIZED_COMMAND
+                Dim Target As String = lpstrCommand.Substring(lpstrCommand.IndexOf(" " & Words(1)) + Words(1).Length + 1).Trim()
+                If Target.StartsWith("""") Then Target = Target.Trim(""""c) Else If Words.Length > 3 Then Return MCIERR_UNRECOGNIZED_KEYWORD
                 D.Hold()
-                SaveWave(D, String.Join(" ", Words, 2, Words.Length - 2))
+                SaveWave(D, Target)
             Case Else
                 Return MCIERR_UNRECOGNIZED_COMMAND
         End Select

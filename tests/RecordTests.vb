@@ -35,10 +35,10 @@ Public Class RecordTests
     Public Sub RecordingsAreNamedByRanksShuffleNumberTitleOrFilter()
         Dim Home As String = NewHome()
         Dim Main As frmMain = Start(Home, Table(Home, Track(Home, 1), Track(Home, 2)), Range:=3)
-        Main.cmbPicupArtist.Text = "A"
+        Main.cmbPicupArtist.Text = "A b"
         For Each Test As Tuple(Of Integer, Short, String) In {
-                Tuple.Create(1, 0S, "rank[1_1].wav"), Tuple.Create(2, 0S, "rank[001].wav"),
-                Tuple.Create(2, 0S, "rank[002].wav"), Tuple.Create(3, 0S, "rank[T1].wav"), Tuple.Create(1, 1S, "rank[A_001].wav")}
+                Tuple.Create(1, 0S, "rank[1_1].wav"), Tuple.Create(2, 0S, "rank[001].wav"), Tuple.Create(2, 0S, "rank[002].wav"),
+                Tuple.Create(3, 0S, "rank[T1_001].wav"), Tuple.Create(3, 0S, "rank[T1_002].wav"), Tuple.Create(1, 1S, "rank[A b_001].wav")}
             Main.cmbPlaymode.SelectedIndex = Test.Item1
             SetField(Main, "Picup", Test.Item2)
             SetField(Main, "PicChanged", CByte(0))

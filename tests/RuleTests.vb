@@ -45,12 +45,20 @@ Public Class RuleTests
         Dim Main As frmMain = Start(Home, Table(Home, Track(Home, 1), Track(Home, 2, Exclude:="x"), Track(Home, 3, "B"), Track(Home, 4)), Range:=5)
 
         For Each Test As Tuple(Of Integer, Integer, String) In {
-                Tuple.Create(1, 2, "3"), Tuple.Create(0, 4, "1"), Tuple.Create(0, 2, "4"), Tuple.Create(3, 4, "3"), Tuple.Create(2, 4, "1")}
+                Tuple.Create(1, 2, "3"), Tuple.Create(0, 4, "1"), Tuple.Create(0, 2, "4"), Tuple.Create(3, 4, "3")}
             Main.cmbPlaymode.SelectedIndex = Test.Item1
             Scroll(Main.scrGyou, Test.Item2)
             Main.butTugi.PerformClick()
             Assert.Equal(Test.Item3, Main.lblJunni.Text)
         Next
+        ' ランダム draws among the other rows that take part, the last one too.
+        Main.cmbPlaymode.SelectedIndex = 2
+        Dim Drawn As New HashSet(Of String)
+        For i As Integer = 1 To 40
+            Main.butTugi.PerformClick()
+            Drawn.Add(Main.lblJunni.Text)
+        Next
+        Assert.Equal({"1", "3", "4"}, Drawn.OrderBy(Function(Rank) Rank))
 
         ' Filtered by artist A: rows 2, 3 (excluded) and 5.
         Main.cmbPlaymode.SelectedIndex = 1
@@ -67,7 +75,7 @@ Public Class RuleTests
     Public Sub ARowWhoseFileIsMissingIsPassedPerPlayMode()
         Dim Home As String = NewHome()
         Dim Main As frmMain = Start(Home, Table(Home, Track(Home, 1), "," & 2 & ",Gone,A,,,,,,26/1/1,10,5," & Path.Combine(Home, "Gone.mp3"),
-                                                 Track(Home, 3), Track(Home, 4)), Range:=5, Row:=5)
+                                                 Track(Home, 3), Track(Home, 4), ",5,Blank,A,,,,,,26/1/1,10,5,"), Range:=6, Row:=5)
 
         For Each Test As Tuple(Of Integer, String) In {Tuple.Create(1, "3"), Tuple.Create(0, "1"), Tuple.Create(2, "1"), Tuple.Create(3, "4")}
             Main.cmbPlaymode.SelectedIndex = Test.Item1
@@ -75,5 +83,10 @@ Public Class RuleTests
             Assert.Equal(Test.Item2, Main.lblJunni.Text)
             Scroll(Main.scrGyou, 5)
         Next
+        ' A row without a path shows its fields and opens no track, whatever lies 1000 rows below.
+        Field(Main, "xlSheet").Cells(1006, 13).Value = Path.Combine(Home, "T1.mp3")
+        Scroll(Main.scrGyou, 6)
+        Assert.Equal("Blank", Main.txtTitle.Text)
+        Assert.Null(Field(Main, "MPath"))
     End Sub
 End Class

@@ -10,7 +10,7 @@ Public Class StartExitTests
         File.WriteAllLines(Path.Combine(Home, "log.txt"), Log)
         File.WriteAllLines(Path.Combine(Home, "cal.txt"), {"Rock", "Pop", ".", "Jazz"})
 
-        RunAndExit(Home, Mp3(Home, "N1", "Zed") & " " & Mp3(Home, "N2", "Zed"))
+        RunAndExit(Home, Mp3(Home, "N1", "Zed") & " """ & Mp3(Directory.CreateDirectory(Path.Combine(Home, "a b")).FullName, "N2", "Zed") & """")
 
         Dim Written As String() = File.ReadAllLines(Path.Combine(Home, "log.txt"), Encoding.Default)
         Log(2) = Home & "\rank.csv"

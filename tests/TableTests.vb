@@ -7,15 +7,16 @@ Public Class TableTests
         Dim Main As frmMain = Start(Home)
         Dim Music As String = Path.Combine(Home, "music")
         Directory.CreateDirectory(Music)
-        Dim Song As String = Mp3(Music, "Song", "Singer")
+        Dim Song As String = Mp3(Music, "Song", "Sing, er".PadRight(30, ChrW(0)))
 
         Answer(DialogResult.Yes)
         Drop(Main, Music)
 
         Dim Made As String = File.ReadAllText(Path.Combine(Music, "music.csv"), Encoding.Default)
-        Assert.StartsWith(Header & vbCrLf & ",1,Song,Singer,,,,,," & Now.ToString("yy/M/d") & ",800,450," & Song & vbCrLf, Made)
+        Assert.StartsWith(Header & vbCrLf & ",1,""Song"",""Sing, er"",,,,,," & Now.ToString("yy/M/d") & ",800,450," & Song & vbCrLf, Made)
         Assert.Equal("1", Main.lblJunni.Text)
-        Assert.Equal("Song", Main.txtTitle.Text)
+        Assert.Equal({"Song", "Sing, er"}, {Main.txtTitle.Text, Main.txtArtist.Text})
+        Assert.Equal(Song, Field(Main, "MPath"))
         Answer(DialogResult.No)
         Drop(Main, Music)
         Assert.True(File.Exists(Path.Combine(Music, "music_1.csv")))
@@ -45,12 +46,12 @@ Public Class TableTests
         Dim Main As frmMain = Start(Home, Table(Home, Track(Home, 1), Track(Home, 2)), Range:=6)
         Dim Long30 As String = Mp3(Home, "ABCDEFGHIJKLMNOPQRSTUVWXYZ1234", "Zed")
 
-        Drop(Main.lblJunni, Long30, Mp3(Home, "Short", "Yu"))
+        Drop(Main.lblJunni, Long30, Mp3(Home, "Short", "Yu".PadRight(30, ChrW(0))))
 
         Assert.Equal("4", Main.lblJunni.Text)
         Assert.Equal("Short", Main.txtTitle.Text)
         Assert.Equal("Yu", Main.txtArtist.Text)
-        Assert.Contains("Zed", Main.cmbPicupArtist.Items.Cast(Of String)())
+        Assert.Equal({"", "A", "Yu", "Zed"}, Main.cmbPicupArtist.Items.Cast(Of String)())
         Scroll(Main.scrGyou, 4)
         Assert.Equal("ABCDEFGHIJKLMNOPQRSTUVWXYZ1234", Main.txtTitle.Text)
         Assert.Equal("Zed", Main.txtArtist.Text)
@@ -106,10 +107,12 @@ Public Class TableTests
         Drop(Main, Home)
         Assert.Contains(",123,45,", File.ReadAllText(Path.Combine(Home, Path.GetFileName(Home) & ".csv"), Encoding.Default))
 
-        Config.rad_1.Checked = True
-        Assert.Equal(Sub1, RecPath)
         Config.rad_2.Checked = True
         Assert.Equal(Home, RecPath)
+        Config.rad_1.Checked = True
+        Assert.Equal(Sub1, RecPath)
+        Config.rad_3.Checked = True ' 指定 keeps the folder that the box shows
+        Assert.Equal({Sub1, Sub1}, {Config.txtRecPath.Text, RecPath})
     End Sub
 
     <Fact>
