@@ -10,27 +10,27 @@ Partial Friend Class frmMain
     Private Sub nudStart_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudStart.ValueChanged
         If Busy Then Exit Sub
         On Error Resume Next
-        Dim 一時Start As Short, Length As Short, End_ As Short
-        一時Start = nudStart.Value
+        Dim Start As Short, Length As Short, End_ As Short
+        Start = nudStart.Value
         Length = nudLength.Value
         End_ = nudEnd.Value
         Busy = True
         ' When start passes end, the length is kept and the end pushed out, capped at OLength:
         ' OLength 240, start 230, length 30 gives end 240, length 10.
-        If 一時Start >= End_ Then
-            If 一時Start + Length < OLength Then
-                nudEnd.Value = 一時Start + Length
+        If Start >= End_ Then
+            If Start + Length < OLength Then
+                nudEnd.Value = Start + Length
             Else
                 nudEnd.Value = OLength
-                nudLength.Value = OLength - 一時Start
+                nudLength.Value = OLength - Start
             End If
         Else
-            nudLength.Value = End_ - 一時Start
+            nudLength.Value = End_ - Start
         End If
         Busy = False
         SorE = 0
         If Auto Then
-            xlSheet.Cells(Gyou, 11).Value = 一時Start
+            xlSheet.Cells(Gyou, 11).Value = Start
             xlSheet.Cells(Gyou, 12).Value = nudLength.Value
         End If
         ' With CutMode 2 the MStart/MLength/MEnd values are left unchanged.
@@ -43,15 +43,15 @@ Partial Friend Class frmMain
     Private Sub nudLength_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudLength.ValueChanged
         If Busy Then Exit Sub
         On Error Resume Next
-        Dim 一時Start As Short, Length As Short, End_ As Short
-        一時Start = nudStart.Value
+        Dim Start As Short, Length As Short, End_ As Short
+        Start = nudStart.Value
         Length = nudLength.Value
         End_ = nudEnd.Value
         Busy = True
         ' With SorE 0 the start stays and the end moves; otherwise the end stays and the start
         ' moves.
         If SorE = 0 Then
-            nudEnd.Value = 一時Start + Length
+            nudEnd.Value = Start + Length
         Else
             nudStart.Value = End_ - Length
         End If
@@ -69,14 +69,14 @@ Partial Friend Class frmMain
     Private Sub nudEnd_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudEnd.ValueChanged
         If Busy Then Exit Sub
         On Error Resume Next
-        Dim 一時Start As Short, Length As Short, End_ As Short
-        一時Start = nudStart.Value
+        Dim Start As Short, Length As Short, End_ As Short
+        Start = nudStart.Value
         Length = nudLength.Value
         End_ = nudEnd.Value
         Busy = True
         ' When end falls to or below start, the start is pulled back by the length, floored at 0:
         ' end 20, length 30 gives start 0, length 20.
-        If 一時Start >= End_ Then
+        If Start >= End_ Then
             If End_ > Length Then
                 nudStart.Value = End_ - Length
             Else
@@ -84,7 +84,7 @@ Partial Friend Class frmMain
                 nudLength.Value = End_
             End If
         Else
-            nudLength.Value = End_ - 一時Start
+            nudLength.Value = End_ - Start
         End If
         Busy = False
         SorE = 0
@@ -125,12 +125,12 @@ Partial Friend Class frmMain
 #Region "情報処理"
     Private Sub butKousin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butKousin.Click
         On Error GoTo Error_
-        Dim 原盤 As String
+        Dim Artist As String
         With xlSheet
             .Cells(Gyou, 3).Value = txtTitle.Text
-            原盤 = txtArtist.Text
-            .Cells(Gyou, 4).Value = 原盤
-            If cmbPicupArtist.Items.Contains(原盤) = False Then cmbPicupArtist.Items.Add(原盤)
+            Artist = txtArtist.Text
+            .Cells(Gyou, 4).Value = Artist
+            If cmbPicupArtist.Items.Contains(Artist) = False Then cmbPicupArtist.Items.Add(Artist)
             .Cells(Gyou, 5).Value = txtLyric.Text
             .Cells(Gyou, 6).Value = txtCompo.Text
             .Cells(Gyou, 7).Value = cmbZok0.Text
@@ -147,60 +147,60 @@ Error_:
     Private Sub butExi_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butExi.Click
         On Error Resume Next
         Escape()
-        ' I1 is reused for log.txt; the number is free again once cal.txt is closed.
-        Dim I1 As Short, L1 As String, L2 As Integer
+        ' fnum is reused for log.txt; the number is free again once cal.txt is closed.
+        Dim fnum As Short, Out As String, i As Integer
         mciSendString("close NM", "", 0, 0)
         '予選候補
-        L1 = ""
+        Out = ""
         With cmbPicupZok.Items()
-            For L2 = 0 To .Count - 1
-                L1 = L1 & .Item(L2) & vbNewLine
+            For i = 0 To .Count - 1
+                Out = Out & .Item(i) & vbNewLine
             Next
         End With
         ' The final "." line ends the list, so readers of cal.txt expect it as a terminator.
-        L1 = L1 & "." & vbNewLine & "↑このピリオドは消さないで！"
-        I1 = FreeFile()
-        FileOpen(I1, AppPath & "\cal.txt", OpenMode.Output)
-        Print(I1, L1, TAB())
-        FileClose(I1)
+        Out = Out & "." & vbNewLine & "↑このピリオドは消さないで！"
+        fnum = FreeFile()
+        FileOpen(fnum, AppPath & "\cal.txt", OpenMode.Output)
+        Print(fnum, Out, TAB())
+        FileClose(fnum)
         'フォーム情報
-        L1 = PlayMode & vbNewLine & Range & vbNewLine
+        Out = PlayMode & vbNewLine & Range & vbNewLine
         If xlBook Is Nothing Then
             ' "@" marks that no workbook was open.
-            L1 = L1 & "@"
+            Out = Out & "@"
         Else
-            L1 = L1 & XlPath & "\" & xlBook.Name
+            Out = Out & XlPath & "\" & xlBook.Name
         End If
-        L1 = L1 & vbNewLine & CutMode & vbNewLine
+        Out = Out & vbNewLine & CutMode & vbNewLine
         With lblJunni.Font()
-            L1 = L1 & .Name & vbNewLine & .Size & vbNewLine & .Bold & vbNewLine & .Italic & vbNewLine
+            Out = Out & .Name & vbNewLine & .Size & vbNewLine & .Bold & vbNewLine & .Italic & vbNewLine
         End With
-        L1 = L1 & Auto & vbNewLine & frmConfig.chbXlEnd.Checked & vbNewLine & SearchMess & vbNewLine & trkVol.Value & vbNewLine & DefoStart & vbNewLine & DefoLength & vbNewLine & RecCut & vbNewLine
+        Out = Out & Auto & vbNewLine & frmConfig.chbXlEnd.Checked & vbNewLine & SearchMess & vbNewLine & trkVol.Value & vbNewLine & DefoStart & vbNewLine & DefoLength & vbNewLine & RecCut & vbNewLine
         If frmConfig.rad_1.Checked Then
-            L1 = L1 & "1" & vbNewLine
+            Out = Out & "1" & vbNewLine
         ElseIf frmConfig.rad_2.Checked Then
-            L1 = L1 & "2" & vbNewLine
+            Out = Out & "2" & vbNewLine
         Else
-            L1 = L1 & RecPath & vbNewLine
+            Out = Out & RecPath & vbNewLine
         End If
-        L1 = L1 & Gyou & vbNewLine
+        Out = Out & Gyou & vbNewLine
         With cmbPath.Items()
             ' Entries at LastIn and LastIn+1 are not saved; "/" separates the two saved groups.
-            For L2 = 0 To LastIn - 1
-                L1 = L1 & .Item(L2).List & vbNewLine & CStr(.Item(L2).ItemData) & vbNewLine
+            For i = 0 To LastIn - 1
+                Out = Out & .Item(i).List & vbNewLine & CStr(.Item(i).ItemData) & vbNewLine
             Next
-            L1 = L1 & "/" & vbNewLine
+            Out = Out & "/" & vbNewLine
             ' The second group exists only when items lie past LastIn+1.
             If LastIn < .Count - 2 Then
-                For L2 = LastIn + 2 To .Count - 1
-                    L1 = L1 & .Item(L2).List & vbNewLine & CStr(.Item(L2).ItemData) & vbNewLine
+                For i = LastIn + 2 To .Count - 1
+                    Out = Out & .Item(i).List & vbNewLine & CStr(.Item(i).ItemData) & vbNewLine
                 Next
             End If
         End With
-        L1 = L1 & "." & vbNewLine & "↑このピリオドは消さないで！"
-        FileOpen(I1, AppPath & "\log.txt", OpenMode.Output)
-        Print(I1, L1, TAB())
-        FileClose(I1)
+        Out = Out & "." & vbNewLine & "↑このピリオドは消さないで！"
+        FileOpen(fnum, AppPath & "\log.txt", OpenMode.Output)
+        Print(fnum, Out, TAB())
+        FileClose(fnum)
         ' Excel is made visible so it is not left hidden if it keeps running.
         xlApp.Visible = True
         If frmConfig.chbXlEnd.Checked And Not xlBook Is Nothing Then xlApp.Quit()
@@ -210,29 +210,29 @@ Error_:
     Private Sub cmbPath_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbPath.SelectedIndexChanged
         On Error GoTo Error_
         If Busy Then Exit Sub
-        Dim L1 As Integer, Path As String
+        Dim Row As Integer, Path As String
         With cmbPath.SelectedItem()
-            L1 = .ItemData()
+            Row = .ItemData()
             Path = .ToString
             '参照先が自由なコンボ
-            Select Case L1
+            Select Case Row
                 ' ItemData above 1 is a cached sheet row; 1 marks a workbook path to open.
                 Case Is > 1
                     '前後編が同じならはしょる
-                    If xlSheet.Cells(L1, 13).Value = Path Then
-                        If L1 > Range Then GoTo Not_Found
+                    If xlSheet.Cells(Row, 13).Value = Path Then
+                        If Row > Range Then GoTo Not_Found
                         ' A file that no longer exists is ignored without a message.
                         If Dir(Path) = "" Then Exit Sub
                         See = True
-                        MChange(L1)
+                        MChange(Row)
                     Else
-                        For L1 = 2 To Range
-                            If xlSheet.Cells(L1, 13).Value = Path Then
+                        For Row = 2 To Range
+                            If xlSheet.Cells(Row, 13).Value = Path Then
                                 If Dir(Path) = "" Then Exit Sub
                                 See = True
                                 ' The found row is cached so later selections skip the search.
-                                .ItemData() = L1
-                                MChange(L1)
+                                .ItemData() = Row
+                                MChange(Row)
                                 Exit Sub
                             End If
                         Next
@@ -249,9 +249,9 @@ Not_Found:
                         End If
                     End If
                 Case 1
-                    ' L1 is reused here to hold the message box result.
-                    L1 = MsgBox(Path & vbNewLine & "を開きますか？", MsgBoxStyle.OkCancel)
-                    If L1 = MsgBoxResult.Ok Then OpenXl(Path)
+                    ' Row is reused here to hold the message box result.
+                    Row = MsgBox(Path & vbNewLine & "を開きますか？", MsgBoxStyle.OkCancel)
+                    If Row = MsgBoxResult.Ok Then OpenXl(Path)
             End Select
         End With
         Exit Sub
@@ -275,7 +275,7 @@ Error_:
     '実はドロップ６種
     Private Sub lblDrdr_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lblDrdr.DragDrop
         On Error Resume Next
-        Dim 一時Path(60) As Byte, L1 As String, Path() As String, L2 As String, CSV As Short, L5 As Integer, L6 As Integer = 2
+        Dim ADTag(60) As Byte, FPath As String, Path() As String, w As String, fnum As Short, k As Integer, Row As Integer = 2
         Path = CType(e.Data.GetData(DataFormats.FileDrop, False), String())
         '外
         Select Case IO.Path.GetExtension(Path(0))
@@ -284,49 +284,49 @@ Error_:
                 Exit Sub
         End Select
         '次のList
-        For Each L1 In Path
-            L2 = IO.Path.GetExtension(L1)
-            Select Case L2
+        For Each FPath In Path
+            w = IO.Path.GetExtension(FPath)
+            Select Case w
                 Case ".mp3", ".MP3"
                     '資料に名前があるか
-                    For L5 = L6 To 1001
-                        If xlSheet.Cells(L5, 13).Value Is Nothing Then
-                            L6 = L5
+                    For k = Row To 1001
+                        If xlSheet.Cells(k, 13).Value Is Nothing Then
+                            Row = k
                             Exit For
                         End If
                     Next
                     '情報読み込み
-                    L5 = FileLen(L1) - 124
-                    CSV = FreeFile()
-                    FileOpen(CSV, L1, OpenMode.Binary)
-                    Seek(CSV, L5)
-                    For L5 = 0 To 59
-                        FileGet(CSV, 一時Path(L5))
+                    k = FileLen(FPath) - 124
+                    fnum = FreeFile()
+                    FileOpen(fnum, FPath, OpenMode.Binary)
+                    Seek(fnum, k)
+                    For k = 0 To 59
+                        FileGet(fnum, ADTag(k))
                     Next
-                    FileClose(CSV)
+                    FileClose(fnum)
                     '転記
-                    xlSheet.Cells(L6, 13).Value = L1
-                    xlSheet.Cells(L6, 12).Value = DefoLength
-                    xlSheet.Cells(L6, 11).Value = DefoStart
-                    xlSheet.Cells(L6, 10).Value = Now.ToString("yy/M/d")
+                    xlSheet.Cells(Row, 13).Value = FPath
+                    xlSheet.Cells(Row, 12).Value = DefoLength
+                    xlSheet.Cells(Row, 11).Value = DefoStart
+                    xlSheet.Cells(Row, 10).Value = Now.ToString("yy/M/d")
                     ' Bytes 30-59 hold the artist and 0-29 the title, padded with spaces or nulls.
-                    L2 = System.Text.Encoding.Default.GetString(一時Path, 30, 30).TrimEnd(Chr(0), " "c)
-                    xlSheet.Cells(L6, 4).Value = L2
-                    If cmbPicupArtist.Items.Contains(L2) = False Then cmbPicupArtist.Items.Add(L2)
-                    xlSheet.Cells(L6, 3).Value = System.Text.Encoding.Default.GetString(一時Path, 0, 30).TrimEnd(Chr(0), " "c)
+                    w = System.Text.Encoding.Default.GetString(ADTag, 30, 30).TrimEnd(Chr(0), " "c)
+                    xlSheet.Cells(Row, 4).Value = w
+                    If cmbPicupArtist.Items.Contains(w) = False Then cmbPicupArtist.Items.Add(w)
+                    xlSheet.Cells(Row, 3).Value = System.Text.Encoding.Default.GetString(ADTag, 0, 30).TrimEnd(Chr(0), " "c)
                     ' Column 2 gets the track number, one less than the row, since data starts at
                     ' row 2.
-                    xlSheet.Cells(L6, 2).Value = L6 - 1
-                    L6 += 1
+                    xlSheet.Cells(Row, 2).Value = Row - 1
+                    Row += 1
                 Case ""
                     ' An entry without extension is treated as a folder only if it exists as one.
-                    If Dir(L1 & "\") = "" Then Exit Select
-                    MakeCSV(L1)
+                    If Dir(FPath & "\") = "" Then Exit Select
+                    MakeCSV(FPath)
             End Select
         Next
-        ' L6 is past 2 only after an MP3 row was written; the last one is selected if inside
+        ' Row is past 2 only after an MP3 row was written; the last one is selected if inside
         ' Range.
-        If L6 <= Range + 1 And L6 > 2 Then MChange(L6 - 1)
+        If Row <= Range + 1 And Row > 2 Then MChange(Row - 1)
     End Sub
 
 #End Region
@@ -416,10 +416,10 @@ Error_:
         '短縮入力の始まり
         If Auto = False Then Exit Sub
         On Error Resume Next
-        Dim L1 As String
-        L1 = txtArtist.Text
-        xlSheet.Cells(Gyou, 4).Value = L1
-        If cmbPicupArtist.Items.Contains(L1) = False Then cmbPicupArtist.Items.Add(L1)
+        Dim Artist As String
+        Artist = txtArtist.Text
+        xlSheet.Cells(Gyou, 4).Value = Artist
+        If cmbPicupArtist.Items.Contains(Artist) = False Then cmbPicupArtist.Items.Add(Artist)
     End Sub
 
     Private Sub txtArtist_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtArtist.TextChanged

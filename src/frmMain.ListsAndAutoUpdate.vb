@@ -65,7 +65,7 @@ Partial Friend Class frmMain
     Private Sub butArl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butArl.Click
         Dim I As Short
         Dim ErrCount As Short
-        Dim AS_TEMP As String
+        Dim Artist As String
 
         Me.Text = "アーティストリストを更新中…"
         With prog
@@ -84,9 +84,9 @@ Partial Friend Class frmMain
                     ErrCount += 1
                     If ErrCount > 20 Then Exit For
                 ElseIf Not xlSheet.Cells(I, 4).Value Is Nothing Then 'アーティスト欄が空欄でない時
-                    AS_TEMP = CStr(xlSheet.Cells(I, 4).Value)
+                    Artist = CStr(xlSheet.Cells(I, 4).Value)
                     ' Each artist is added once, in order of first appearance.
-                    If Not .Contains(AS_TEMP) Then .Add(AS_TEMP)
+                    If Not .Contains(Artist) Then .Add(Artist)
                     ErrCount = 0
                 End If
 
