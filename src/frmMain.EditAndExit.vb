@@ -334,9 +334,7 @@ Error_:
     'Timer' Timer Event Procedure Ver.2009.02.04
     Private Sub Timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer.Tick
         On Error Resume Next
-        Dim L1 As String
-        L1 = "status NM position"
-        mciSendString(L1, Buffer, Len(Buffer), 0)
+        mciSendString("status NM position", Buffer, Len(Buffer), 0)
         ' Val reads only the leading number, so trailing padding in Buffer is ignored.
         MNow = Val(Buffer) / 100  '現在位置
         'ドラッグ中じゃないか

@@ -54,12 +54,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub trkVol_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles trkVol.Scroll
-        Dim CmdStr As String
-        Dim ReStr As String
         ' Trackbar value times 10, e.g. 50 sends "volume to 500". The MCI result is ignored.
-        CmdStr = "setaudio NM volume to " & CStr(10 * CInt(trkVol.Value))
-        ReStr = ""
-        mciSendString(CmdStr, ReStr, 0, 0)
+        mciSendString("setaudio NM volume to " & 10 * trkVol.Value, "", 0, 0)
     End Sub
 
     Private Sub butArl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butArl.Click
@@ -108,12 +104,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub cmbSpeed_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbSpeed.SelectedIndexChanged
-        Dim CmdStr As String
-        Dim ReStr As String
         ' Higher index means slower: index 0 sends 1500, index 10 sends 1000, index 20 sends 500.
-        CmdStr = "set NM speed " & CStr(50 * CInt(30 - cmbSpeed.SelectedIndex))
-        ReStr = ""
-        mciSendString(CmdStr, ReStr, 0, 0)
+        mciSendString("set NM speed " & 50 * (30 - cmbSpeed.SelectedIndex), "", 0, 0)
     End Sub
 
     Private Sub lblJunni_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lblJunni.DragEnter

@@ -395,8 +395,6 @@ Partial Class frmMain
     Private Sub butTugi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butTugi.Click
 
         Dim j As Short
-
-        Dim f As Excel.Worksheet
         Dim a As Short, w As Short
 
         If Busy = True Then Exit Sub
@@ -430,8 +428,6 @@ Partial Class frmMain
 
         See = False
 
-        f = xlSheet
-
 
         Select Case PlayMode
 
@@ -450,7 +446,7 @@ Partial Class frmMain
 
                         j = IIf(j > 2, j - 1, Range)
 
-                        If LTrim$(f.Cells(j, 1).Value) = "" Then Exit For
+                        If LTrim$(xlSheet.Cells(j, 1).Value) = "" Then Exit For
 
                     Next a
 
@@ -472,7 +468,7 @@ Partial Class frmMain
 
                         j = CInt(lisPicUp.Items(w))
 
-                        If LTrim$(f.Cells(j, 1).Value) = "" Then Exit For
+                        If LTrim$(xlSheet.Cells(j, 1).Value) = "" Then Exit For
 
                     Next a
 
@@ -488,7 +484,7 @@ Partial Class frmMain
 
                     For a = 2 To Range
                         j = IIf(j < Range, j + 1, 2)
-                        If LTrim$(f.Cells(j, 1).Value) = "" Then Exit For
+                        If LTrim$(xlSheet.Cells(j, 1).Value) = "" Then Exit For
                     Next a
 
                     If a > Range Then a = -1
@@ -502,7 +498,7 @@ Partial Class frmMain
                         w = IIf(w = Picup - 1, 0, w + 1)
                         j = CInt(lisPicUp.Items(w))
 
-                        If LTrim$(f.Cells(j, 1).Value) = "" Then Exit For
+                        If LTrim$(xlSheet.Cells(j, 1).Value) = "" Then Exit For
                     Next a
 
                     If a > Picup Then a = -1 Else lisPicUp.SelectedIndex = w
@@ -521,9 +517,9 @@ Partial Class frmMain
 
                         '再生中の曲と同一の曲が選ばれないように
                         If j <> Gyou Then
-                            If LTrim$(f.Cells(j, 1).Value) = "" And f.Cells(j, 13).Value IsNot Nothing Then
+                            If LTrim$(xlSheet.Cells(j, 1).Value) = "" And xlSheet.Cells(j, 13).Value IsNot Nothing Then
                                 'ファイルがあるか
-                                If Dir(f.Cells(j, 13).Value) <> "" Then Exit For
+                                If Dir(xlSheet.Cells(j, 13).Value) <> "" Then Exit For
                             End If
                         End If
 
@@ -535,7 +531,7 @@ Partial Class frmMain
                 ElseIf Picup = 1 Or Range = 2 Then
 
                     ' With only one candidate, replay the current row if it is still playable.
-                    If f.Cells(Gyou, 1).Value = "" Then
+                    If xlSheet.Cells(Gyou, 1).Value = "" Then
 
                         If CutMode = 1 Then GetSLE()
                         SetStart() '巻き戻し
@@ -559,7 +555,7 @@ Partial Class frmMain
 
                     ' If the randomly chosen row is not playable, scan forward from it for the
                     ' next one that is.
-                    If LTrim$(f.Cells(j, 1).Value) <> "" Then
+                    If LTrim$(xlSheet.Cells(j, 1).Value) <> "" Then
 
                         w = lisPicUp.SelectedIndex
 
@@ -568,7 +564,7 @@ Partial Class frmMain
                             w = IIf(w = Picup - 1, 0, w + 1)
                             j = CInt(lisPicUp.Items(w))
 
-                            If LTrim$(f.Cells(j, 1).Value) = "" Then Exit For
+                            If LTrim$(xlSheet.Cells(j, 1).Value) = "" Then Exit For
                         Next a
 
                         If a > Picup Then a = -1 Else lisPicUp.SelectedIndex = w
@@ -579,7 +575,7 @@ Partial Class frmMain
                 End If
 
             Case 3 'ベタループ
-                If LTrim$(f.Cells(Gyou, 1).Value) = "" Then
+                If LTrim$(xlSheet.Cells(Gyou, 1).Value) = "" Then
 
                     If CutMode = 1 Then GetSLE()
                     SetStart() '巻き戻し
@@ -591,8 +587,6 @@ Partial Class frmMain
                 End If
 
         End Select
-
-        f = Nothing
 
         'おわり
 
@@ -626,7 +620,7 @@ skip:
         Draggen = False
 
         ' Two zeros are appended, so MNow=35 seeks to 3500 in the device's time format.
-        mciSendString(("seek NM to " & MNow & "00"), "", 0, 0)
+        mciSendString("seek NM to " & MNow & "00", "", 0, 0)
     End Sub
 
 End Class

@@ -1,4 +1,3 @@
-Imports Microsoft.Office.Core
 Imports Microsoft.Office.Interop
 Imports System.IO
 Imports System.Threading
@@ -313,7 +312,7 @@ L0:     FileClose() : Escape()
                 End Select
                 .BackColor = Color.FromArgb(red, green, blue)
                 ' A channel sum of 630 or more gets black text, anything darker gets white.
-                .ForeColor = IIf(CShort(red + green + blue) < 630, Color.White, Color.Black)
+                .ForeColor = IIf(red + green + blue < 630, Color.White, Color.Black)
             End If
         End With
         If Err > 0 Then Escape()
@@ -467,9 +466,9 @@ L1:     Escape()
         MNow = scrPlay.Value : nudNow.Value = MNow
         Draggen = False  'timerでsee=falseに。ループを防ぐだけ。
         ' MNow 123 becomes "seek NM to 12300", the inverse of the division by 100 in MChange.
-        Dim Out As String = "seek NM to " & MNow & "00" : mciSendString(Out, "", 0, 0)
+        mciSendString("seek NM to " & MNow & "00", "", 0, 0)
         ' Play is sent again after the seek only when playback was running.
-        If Playing = 1 Then Out = "play NM" : mciSendString(Out, "", 0, 0)
+        If Playing = 1 Then mciSendString("play NM", "", 0, 0)
     End Sub
 
 End Class

@@ -12,7 +12,6 @@ Partial Friend Class frmMain
         Dim SearchMode As Short
         Dim Mstring As String = ""
         Dim Zok As String
-        Dim Pro As ProgressBar
         ' While recording, play first ends the recording if it is playing. Otherwise, when limRec
         ' is false, it hands off to the record button.
         If Recording > 0 Then
@@ -51,22 +50,21 @@ Partial Friend Class frmMain
                     Me.Enabled = False
 
                     Me.Refresh()
-                    Pro = prog
                     Select Case SearchMode
                         Case 1
                             Mstring = cmbPicupArtist.Text
-                            Pro.Maximum = Range
-                            Pro.Visible = True
+                            prog.Maximum = Range
+                            prog.Visible = True
                             ' i is a Short, so a Range above 32767 overflows and jumps to Escape.
                             ' Scanning starts at row 2.
                             For i = 2 To Range
                                 If xlSheet.Cells(i, 4).Value = Mstring Then lisPicUp.Items.Add(i)
-                                Pro.Value = i
+                                prog.Value = i
                             Next
                         Case 2
                             Mstring = cmbPicupZok.Text
-                            Pro.Maximum = Range
-                            Pro.Visible = True
+                            prog.Maximum = Range
+                            prog.Visible = True
                             For i = 2 To Range
                                 ' A category match on any of columns 7, 8 or 9 counts.
                                 If xlSheet.Cells(i, 7).Value = Mstring Or _
@@ -74,13 +72,13 @@ Partial Friend Class frmMain
                                 xlSheet.Cells(i, 9).Value = Mstring Then
                                     lisPicUp.Items.Add(i)
                                 End If
-                                Pro.Value = i
+                                prog.Value = i
                             Next
                         Case 3
                             Mstring = cmbPicupArtist.Text
                             Zok = cmbPicupZok.Text
-                            Pro.Maximum = Range
-                            Pro.Visible = True
+                            prog.Maximum = Range
+                            prog.Visible = True
                             For i = 2 To Range
                                 If xlSheet.Cells(i, 4).Value = Mstring And _
                                 (xlSheet.Cells(i, 7).Value = Zok Or _
@@ -88,7 +86,7 @@ Partial Friend Class frmMain
                                 xlSheet.Cells(i, 9).Value = Zok) Then
                                     lisPicUp.Items.Add(i)
                                 End If
-                                Pro.Value = i
+                                prog.Value = i
                             Next
                     End Select
 
@@ -109,9 +107,8 @@ Partial Friend Class frmMain
                         cmbPicupArtist.Text = ""
                         cmbPicupZok.Text = ""
                     End If
-                    Pro.Visible = False
-                    Pro.Value = 0
-                    Pro = Nothing
+                    prog.Visible = False
+                    prog.Value = 0
                     Me.Text = "みだれうち"
                     Me.Enabled = True
 
