@@ -128,7 +128,7 @@ Module Helpers
         For Each Built As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
             If Built.EndsWith(".dll") Or Built.EndsWith("Midareuchi.exe") Then File.Copy(Built, Path.Combine(Home, Path.GetFileName(Built)))
         Next
-        Dim Run As New ProcessStartInfo("xvfb-run", "-a sh -c 'mono Midareuchi.exe " & Args & " & xdotool key --window $(xdotool search --sync --onlyvisible --name . | head -1) Escape; wait'") With {
+        Dim Run As New ProcessStartInfo("xvfb-run", "-a -s ""-ac -screen 0 1280x1024x24"" sh -c 'mono Midareuchi.exe " & Args & " & xdotool key --window $(xdotool search --sync --onlyvisible --name . | head -1) Escape; wait'") With {
             .WorkingDirectory = Home, .UseShellExecute = False}
         Using Child As Process = Process.Start(Run)
             Assert.True(Child.WaitForExit(60000))
